@@ -77,6 +77,7 @@ Partial Class FormMain
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.FileNameLbl = New System.Windows.Forms.Label()
         Me.StringNumTextBox = New System.Windows.Forms.TextBox()
+        Me.btnPlay = New System.Windows.Forms.Button()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -463,11 +464,21 @@ Partial Class FormMain
         Me.StringNumTextBox.TabStop = False
         Me.StringNumTextBox.Visible = False
         '
+        'btnPlay
+        '
+        Me.btnPlay.Location = New System.Drawing.Point(12, 516)
+        Me.btnPlay.Name = "btnPlay"
+        Me.btnPlay.Size = New System.Drawing.Size(75, 23)
+        Me.btnPlay.TabIndex = 20
+        Me.btnPlay.Text = "Play"
+        Me.btnPlay.UseVisualStyleBackColor = True
+        '
         'FormMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(612, 554)
+        Me.Controls.Add(Me.btnPlay)
         Me.Controls.Add(Me.StringNumTextBox)
         Me.Controls.Add(Me.FileNameLbl)
         Me.Controls.Add(Me.TwelveStringTextBox)
@@ -488,7 +499,7 @@ Partial Class FormMain
         Me.MainMenuStrip = Me.MenuStrip1
         Me.MaximizeBox = False
         Me.Name = "FormMain"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
         Me.ResumeLayout(False)
@@ -549,5 +560,6 @@ Partial Class FormMain
     Friend WithEvents StringNumTextBox As System.Windows.Forms.TextBox
     Friend WithEvents UpgradeTablatureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents IntervalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnPlay As System.Windows.Forms.Button
 
 End Class

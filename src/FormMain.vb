@@ -205,6 +205,7 @@ err:
                 TabTextBox.SelectionLength = 1
             Loop Until TabTextBox.SelectedText = ""
             TabTextBox.DeselectAll()
+            TwelveStringTextBox.DeselectAll()
             TwelveStringTextBox.SelectAll()
             TwelveStringTextBox.Copy()
             TabTextBox.SelectionLength = 1
@@ -230,6 +231,7 @@ err:
                     TabTextBox.SelectionLength = 1
                 Loop Until TabTextBox.SelectedText = ""
                 TabTextBox.DeselectAll()
+                SevenStringTextBox.DeselectAll()
                 SevenStringTextBox.SelectAll()
                 SevenStringTextBox.Copy()
                 TabTextBox.SelectionLength = 1
@@ -254,6 +256,7 @@ err:
                         TabTextBox.SelectionLength = 1
                     Loop Until TabTextBox.SelectedText = ""
                     TabTextBox.DeselectAll()
+                    SixStringTextBox.DeselectAll()
                     SixStringTextBox.SelectAll()
                     SixStringTextBox.Copy()
                     TabTextBox.SelectionLength = 1
@@ -278,6 +281,7 @@ err:
                             TabTextBox.SelectionLength = 1
                         Loop Until TabTextBox.SelectedText = ""
                         TabTextBox.DeselectAll()
+                        FiveStringTextBox.DeselectAll()
                         FiveStringTextBox.SelectAll()
                         FiveStringTextBox.Copy()
                         TabTextBox.SelectionLength = 1
@@ -301,6 +305,7 @@ err:
                             TabTextBox.SelectionLength = 1
                         Loop Until TabTextBox.SelectedText = ""
                         TabTextBox.DeselectAll()
+                        FourStringTextBox.DeselectAll()
                         FourStringTextBox.SelectAll()
                         FourStringTextBox.Copy()
                         TabTextBox.SelectionLength = 1
@@ -758,6 +763,7 @@ err:
 
                 TabTextBox.SelectionStart = 77
                 TabTextBox.DeselectAll()
+                LineTextBox.DeselectAll()
                 LineTextBox.SelectAll()
                 LineTextBox.Copy()
                 TabTextBox.Paste()
@@ -788,6 +794,8 @@ err:
             FileName = FileNameLbl.Text
 
             TabTextBox.SelectionStart = 77
+            TabTextBox.DeselectAll()
+            LineTextBox.DeselectAll()
             LineTextBox.SelectAll()
             LineTextBox.Copy()
             TabTextBox.Paste()
@@ -828,6 +836,8 @@ err:
         End If
         If FileName <> "" Then
             TabTextBox.SelectionStart = 77
+            TabTextBox.DeselectAll()
+            LineTextBox.DeselectAll()
             LineTextBox.SelectAll()
             LineTextBox.Copy()
             TabTextBox.Paste()
@@ -861,6 +871,7 @@ err:
 
     Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItem.Click
         On Error GoTo err
+        TabTextBox.DeselectAll()
         TabTextBox.SelectAll()
         Exit Sub
 err:
@@ -897,7 +908,9 @@ err:
         End If
         ' SelectAll makes the first paste replace the whole text. The other four append, giving
         ' five blank lines.
+        TabTextBox.DeselectAll()
         TabTextBox.SelectAll()
+        SpaceTextBox.DeselectAll()
         SpaceTextBox.SelectAll()
         SpaceTextBox.Copy()
         For I = 1 To 5 Step 1
@@ -1277,6 +1290,7 @@ err:
             Left = Left - Length
             TabTextBox.SelectionStart = Left
         End If
+        LineTextBox.DeselectAll()
         LineTextBox.SelectAll()
         LineTextBox.Copy()
         ' Pasting at the start of the line pushes the current line down. Each pasted line is a
@@ -1304,6 +1318,7 @@ err:
             Left = Left - Length
             TabTextBox.SelectionStart = Left
         End If
+        LineTextBox.DeselectAll()
         LineTextBox.SelectAll()
         LineTextBox.Copy()
         For I = 1 To 2 Step 1
@@ -1331,6 +1346,7 @@ err:
             Left = Left - Length
             TabTextBox.SelectionStart = Left
         End If
+        LineTextBox.DeselectAll()
         LineTextBox.SelectAll()
         LineTextBox.Copy()
         For I = 1 To 3 Step 1
@@ -1358,6 +1374,7 @@ err:
             Left = Left - Length
             TabTextBox.SelectionStart = Left
         End If
+        LineTextBox.DeselectAll()
         LineTextBox.SelectAll()
         LineTextBox.Copy()
         For I = 1 To 4 Step 1
@@ -1385,6 +1402,7 @@ err:
             Left = Left - Length
             TabTextBox.SelectionStart = Left
         End If
+        LineTextBox.DeselectAll()
         LineTextBox.SelectAll()
         LineTextBox.Copy()
         For I = 1 To 5 Step 1
@@ -1495,7 +1513,7 @@ err:
 err:
         MsgBox("error in UpgradeTablatureToolStripMenuItem_Click", MsgBoxStyle.Critical)
     End Sub
-    Private Sub btnPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlay.Click
         On Error GoTo err
         EndLocation = ""
         CursorLocation = 0
