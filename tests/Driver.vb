@@ -42,8 +42,9 @@ Module Driver
     End Sub
 
     ''' <summary>
-    ''' Runs act, answering each modal window that opens with the next reply: a button's text, or for
-    ''' a file dialog the path to enter. Returns the text of every message box shown.
+    ''' Runs act, answering each modal window that opens with the next reply: a button's text, for a
+    ''' file dialog the path to enter, or "Option>Button" to check a radio button first. Returns the
+    ''' text of every message box shown.
     ''' </summary>
     Public Function Answer(ByVal act As Action, ByVal ParamArray replies() As String) As List(Of String)
         Dim shown As New List(Of String)
@@ -59,6 +60,10 @@ Module Driver
                 Dim field = window.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If field IsNot Nothing Then shown.Add(CStr(field.GetValue(window)))
                 Dim buttons = Controls(window).OfType(Of Button)().Where(Function(b) b.Visible).ToList()
+                If reply.Contains(">") Then
+                    Controls(window).OfType(Of RadioButton)().First(Function(r) r.Text.Replace("&", "") = reply.Split(">"c)(0)).Checked = True
+                    reply = reply.Split(">"c)(1)
+                End If
                 If reply.StartsWith("/") Then
                     Controls(window).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = reply
                     reply = If(buttons.Any(Function(b) Name(b) = "Save"), "Save", "Open")
