@@ -1172,11 +1172,13 @@ err:
             SevenToolStripMenuItem.Checked = False
             TwelveToolStripMenuItem.Checked = False
             TabTextBox.DeselectAll()
+            Upgrade = 1
             MsgBox(msga, MsgBoxStyle.Information)
             TabTextBox.SelectionStart = 77
             ChangeLbl.Text = "0"
         Else
             T2 = 0
+            Upgrade = 0
             TabTextBox.DeselectAll()
             TabTextBox.SelectionStart = 77
             TabTextBox.SelectionLength = 77

@@ -4,6 +4,13 @@ Public Class FileTests
     Private ReadOnly Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "tabwriter-" & Guid.NewGuid().ToString("N"))).FullName
     Private Shared ReadOnly Staff As String = Blank & StringLine("G") & StringLine("D") & StringLine("A") & StringLine("E") & Blank
 
+    ''' <summary>A file in the earlier format: no marker line.</summary>
+    Private Function OldFile() As String
+        Dim path = IO.Path.Combine(Folder, "old.twf")
+        IO.File.WriteAllText(path, Blank & Staff)
+        Return path
+    End Function
+
     <Fact>
     Public Sub NewAsksToSaveThenGivesFiveBlankLines()
         Dim form = Start(Saved("4", Blank, Blank) & Staff)
@@ -59,21 +66,26 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub OpenEarlierFormatAndSaveUpgrades()
+    Public Sub OpenEarlierFormatRefusesUntilCountChosen()
         Dim form = Start(Saved("6", Blank, Blank))
-        Dim path = IO.Path.Combine(Folder, "old.twf")
-        IO.File.WriteAllText(path, Blank & Staff)
+        Dim path = OldFile()
         Assert.Equal({form.msga}, Answer(Sub() form.OpenToolStripMenuItem.PerformClick(), path))
         Assert.Equal(Blank & Staff, form.TabTextBox.Text)
         Assert.Equal({form.msgc}, Answer(Sub() form.AddScaleToolStripMenuItem1.PerformClick()))
+        Assert.Equal({form.msgb}, Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
+        Assert.Equal(Blank & Staff, IO.File.ReadAllText(path))
+        Dim marked = IO.Path.Combine(Folder, "marked.twf")
+        IO.File.WriteAllText(marked, Saved("7", Blank, Staff))
+        Assert.Empty(Answer(Sub() form.OpenToolStripMenuItem.PerformClick(), marked))
+        Assert.Empty(Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
+        Assert.Equal(Saved("7", Blank, Staff), IO.File.ReadAllText(marked))
         Finish(form)
     End Sub
 
     <Fact>
     Public Sub UpgradeTablatureSavesOnlyAfterACountIsChosen()
         Dim form = Start(Saved("6", Blank, Blank))
-        Dim path = IO.Path.Combine(Folder, "old.twf")
-        IO.File.WriteAllText(path, Blank & Staff)
+        Dim path = OldFile()
         Assert.Equal({form.msga}, Answer(Sub() form.UpgradeTablatureToolStripMenuItem.PerformClick(), path))
         Assert.Equal(Blank & Staff, form.TabTextBox.Text)
         Assert.False(form.SixToolStripMenuItem.Checked)
@@ -89,8 +101,7 @@ Public Class FileTests
     <Fact>
     Public Sub SaveAsWritesANewNameAndTellsOfTheUpgrade()
         Dim form = Start(Saved("6", Blank, Blank))
-        Dim path = IO.Path.Combine(Folder, "old.twf")
-        IO.File.WriteAllText(path, Blank & Staff)
+        Dim path = OldFile()
         Answer(Sub() form.UpgradeTablatureToolStripMenuItem.PerformClick(), path)
         Assert.Equal({form.msgb}, Answer(Sub() form.SaveAsToolStripMenuItem.PerformClick()))
         form.FiveToolStripMenuItem.PerformClick()
@@ -108,8 +119,7 @@ Public Class FileTests
     <Fact>
     Public Sub SaveAsCancelledWithNoFileKeepsTheUpgradePending()
         Dim form = Start(Saved("6", Blank, Blank))
-        Dim path = IO.Path.Combine(Folder, "old.twf")
-        IO.File.WriteAllText(path, Blank & Staff)
+        Dim path = OldFile()
         Answer(Sub() form.UpgradeTablatureToolStripMenuItem.PerformClick(), path)
         form.SixToolStripMenuItem.PerformClick()
         Answer(Sub() form.NewToolStripMenuItem.PerformClick(), "No")
