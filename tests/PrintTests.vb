@@ -11,13 +11,16 @@ Public Class PrintTests
         Dim pdf As String = Nothing
         For i = 1 To 60
             pdf = IO.Directory.GetFiles(Output).Except(before).FirstOrDefault()
-            If pdf IsNot Nothing Then Exit For
+            If pdf IsNot Nothing AndAlso Run("lpstat", "-o") = "" Then Exit For
             Threading.Thread.Sleep(500)
         Next
         Assert.NotNull(pdf)
-        Threading.Thread.Sleep(1000)
-        Dim text = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        Dim text = Run("pdftotext", "-layout """ & pdf & """ -")
         Return text.Split(ChrW(12)).Where(Function(page) page.Trim() <> "").ToArray()
+    End Function
+
+    Private Shared Function Run(ByVal command As String, ByVal arguments As String) As String
+        Return Process.Start(New ProcessStartInfo(command, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
     End Function
 
     ''' <summary>The numbers of the "Lnnn" lines on a page, top to bottom; a wrapped line fails.</summary>

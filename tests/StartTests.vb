@@ -71,7 +71,7 @@ Public Class StartTests
     Public Sub StartWithNoFileOpensNewDocument()
         Dim program = Process.Start("mono", "TabWriter3.exe")
         Try
-            Dim search = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name ""^Tab Writer - New Tab Writer File$""") With {.UseShellExecute = False})
+            Dim search = Process.Start(New ProcessStartInfo("xdotool", "search --sync --pid " & program.Id & " --name ""^Tab Writer - New Tab Writer File$""") With {.UseShellExecute = False})
             Assert.True(search.WaitForExit(30000))
             Assert.Equal(0, search.ExitCode)
         Finally
