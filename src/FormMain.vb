@@ -932,6 +932,7 @@ err:
     Private Sub TabTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabTextBox.TextChanged
         On Error GoTo err
         ChangeLbl.Text = "1"
+        TabTextBox.Invalidate()
         Exit Sub
 err:
         MsgBox("error in TabTextBox_TextChanged", MsgBoxStyle.Critical)
