@@ -454,6 +454,8 @@ err:
             ' Cleared at the last page so the next print job starts from the top of the text.
             _charsPrinted = 0
         End If
+        fnt.Dispose()
+        strmtFrmt.Dispose()
         Exit Sub
 err:
         MsgBox("error in pdoc_PrintPage", MsgBoxStyle.Critical)
@@ -482,7 +484,7 @@ err:
 
     ''' <summary>
     ''' The window position and string count are stored before the save prompt, so they are kept
-    ''' whatever the answer. The prompt has no Cancel, so closing always goes ahead.
+    ''' whatever the answer. The prompt has no Cancel, so closing goes ahead unless the save fails.
     ''' </summary>
     Private Sub FormMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error GoTo err
@@ -502,6 +504,7 @@ err:
         Exit Sub
 err:
         MsgBox("error in FormMain_FormClosing", MsgBoxStyle.Critical)
+        e.Cancel = True
     End Sub
 
     Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -750,6 +753,7 @@ err:
         On Error GoTo err
         Dim FileRead As System.IO.StreamWriter
         Dim FileName As String = ""
+        Dim Marked As Boolean = False
         ' An empty FileTitle means the text has never been saved, so the dialog supplies the path.
         ' Cancelling the dialog leaves FileName empty and nothing is written.
         If FileTitle = "" Then
@@ -767,6 +771,7 @@ err:
                 LineTextBox.SelectAll()
                 LineTextBox.Copy()
                 TabTextBox.Paste()
+                Marked = True
 
                 TabTextBox.SelectionStart = 77
                 StringNumTextBox.SelectAll()
@@ -799,6 +804,7 @@ err:
             LineTextBox.SelectAll()
             LineTextBox.Copy()
             TabTextBox.Paste()
+            Marked = True
 
             TabTextBox.SelectionStart = 77
             StringNumTextBox.SelectAll()
@@ -822,17 +828,29 @@ err:
         Exit Sub
 err:
         MsgBox("error in SaveFile", MsgBoxStyle.Critical)
+        ' When the file cannot be written, the marker line is cut out again and the error goes on
+        ' to the caller, which then stops instead of going on as if the text were saved.
+        Dim Failure As Exception = Err.GetException()
+        If Marked Then
+            TabTextBox.SelectionStart = 77
+            TabTextBox.SelectionLength = 77
+            TabTextBox.Cut()
+        End If
+        Throw Failure
     End Sub
 
     Private Sub SaveFileAs()
         On Error GoTo err
         Dim FileRead As System.IO.StreamWriter
         Dim FileName As String = ""
+        Dim Marked As Boolean = False
         SaveFileDialog1.Filter = "Tablature File (*.twf)|*.twf|Text File (*.txt)|*.txt"
         SaveFileDialog1.FileName = FileTitle
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             FileName = SaveFileDialog1.FileName
             FileNameLbl.Text = FileName
+        Else
+            FileNameLbl.Text = ""
         End If
         If FileName <> "" Then
             TabTextBox.SelectionStart = 77
@@ -841,6 +859,7 @@ err:
             LineTextBox.SelectAll()
             LineTextBox.Copy()
             TabTextBox.Paste()
+            Marked = True
             TabTextBox.SelectionStart = 77
             StringNumTextBox.SelectAll()
             StringNumTextBox.Copy()
@@ -859,6 +878,14 @@ err:
         Exit Sub
 err:
         MsgBox("error in SaveFileAs", MsgBoxStyle.Critical)
+        ' As in SaveFile.
+        Dim Failure As Exception = Err.GetException()
+        If Marked Then
+            TabTextBox.SelectionStart = 77
+            TabTextBox.SelectionLength = 77
+            TabTextBox.Cut()
+        End If
+        Throw Failure
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
@@ -917,6 +944,8 @@ err:
             TabTextBox.Paste()
         Next
         ChangeLbl.Text = "0"
+        T2 = 0
+        Upgrade = 0
         FileTitle = ""
         FileNameLbl.Text = ""
         Me.Text = "Tab Writer - New Tab Writer File"
@@ -1229,8 +1258,8 @@ err:
                 Exit Sub
             End If
         End If
-        ' FileNameLbl is empty here only if there was no file before and the dialog was cancelled.
-        ' The old name is restored and the upgrade stays pending.
+        ' FileNameLbl is empty here only if the dialog was cancelled. The old name is restored and
+        ' the upgrade stays pending.
         If FileNameLbl.Text = "" Then
             If Upgrade = 1 Then
                 MsgBox(msgj, MsgBoxStyle.Information)
@@ -1269,6 +1298,7 @@ err:
         Exit Sub
 err:
         MsgBox("error in SaveAsToolStripMenuItem_Click", MsgBoxStyle.Critical)
+        FileNameLbl.Text = T
     End Sub
     ''' <summary>
     ''' Inserts blank lines above the line that holds the caret.
@@ -1860,7 +1890,7 @@ err:
             fret = 0
             I = Z
             S = Z
-            Do Until I = MovingZ
+            Do Until I >= MovingZ
                 PositionStart = S + fret
                 StringNumber = 1
                 TabTextBox.SelectionStart = PositionStart

@@ -39,11 +39,21 @@ Public Class FileTests
         Assert.Equal("0", form.ChangeLbl.Text)
         Press(form, 7 * 77 + 9, "type 12")
         text = form.TabTextBox.Text
+        form.SelectAllToolStripMenuItem.PerformClick()
         Assert.Empty(Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
-        Assert.Equal(Saved("4", Blank, text.Substring(77)), IO.File.ReadAllText(path))
+        Dim written = IO.File.ReadAllText(path)
+        Assert.Equal(Saved("4", Blank, text.Substring(77)), written)
         Assert.Equal(text, form.TabTextBox.Text)
+        IO.Directory.Delete(Folder, True)
+        Press(form, 7 * 77 + 12, "type 3")
+        Dim edited = form.TabTextBox.Text
+        Assert.Equal({"error in SaveFile", "error in SaveToolStripMenuItem_Click"}, Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
+        Assert.Equal(edited, form.TabTextBox.Text)
+        Assert.Equal({"Do You Want To Save The Changes To " & IO.Path.Combine(Folder, "song") & "?", "error in SaveFile", "error in FormMain_FormClosing"},
+                     Answer(Sub() form.ExitToolStripMenuItem.PerformClick(), "Yes"))
+        Assert.False(form.IsDisposed)
         Finish(form)
-        form = Start(IO.File.ReadAllText(path))
+        form = Start(written)
         Assert.Equal(text, form.TabTextBox.Text)
         Assert.Equal("4", form.StringsLbl.Text)
         Finish(form)
@@ -113,18 +123,21 @@ Public Class FileTests
         Assert.Equal(text, form.TabTextBox.Text)
         Assert.Equal("Tab Writer - " & IO.Path.Combine(Folder, "copy"), form.Text)
         Assert.Equal(Blank & Staff, IO.File.ReadAllText(path))
+        Assert.Equal({"error in SaveFileAs", "error in SaveAsToolStripMenuItem_Click"}, Answer(Sub() form.SaveAsToolStripMenuItem.PerformClick(), IO.Path.Combine(Folder, "gone", "copy.twf")))
+        Assert.Equal(text, form.TabTextBox.Text)
+        Assert.Equal(copy, form.FileNameLbl.Text)
         Finish(form)
     End Sub
 
     <Fact>
-    Public Sub SaveAsCancelledWithNoFileKeepsTheUpgradePending()
+    Public Sub SaveAsCancelledKeepsTheUpgradePending()
         Dim form = Start(Saved("6", Blank, Blank))
         Dim path = OldFile()
         Answer(Sub() form.UpgradeTablatureToolStripMenuItem.PerformClick(), path)
         form.SixToolStripMenuItem.PerformClick()
-        Answer(Sub() form.NewToolStripMenuItem.PerformClick(), "No")
         Assert.Equal({form.msgj}, Answer(Sub() form.SaveAsToolStripMenuItem.PerformClick(), "Cancel"))
-        Assert.Equal("Tab Writer - New Tab Writer File", form.Text)
+        Assert.Equal({form.msge}, Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
+        Assert.Equal(Saved("6", Blank, Staff), IO.File.ReadAllText(path))
         Finish(form)
     End Sub
 

@@ -6,7 +6,7 @@ Public Class PlayTests
         Dim count = Blank.Remove(3, 1).Insert(3, "3")
         Dim tab = Saved("6", Blank, Blank, count,
                         StringLine("e", "--0-----------|"), StringLine("b", "----12--------|"), StringLine("G", "--------------|"),
-                        StringLine("D", "--7------5----|"), StringLine("A", "--------------|"), StringLine("E", "-----------31-|"), Blank,
+                        StringLine("D", "--7------5----|"), StringLine("A").Remove(73, 2).Insert(73, "10"), StringLine("E", "-----------31-|"), Blank,
                         Blank.Remove(3, 3).Insert(3, "R12"),
                         StringLine("e"), StringLine("b"), StringLine("G", "-1"), StringLine("D"), StringLine("A"), StringLine("E"), Blank)
         Dim form = Start(tab)
@@ -18,7 +18,7 @@ Public Class PlayTests
         Threading.Thread.Sleep(1000)
         watch.Kill()
         Dim played = watch.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-        Dim staff = {"e0.wav", "b12.wav", "D5.wav"}
+        Dim staff = {"e0.wav", "b12.wav", "D5.wav", "A10.wav"}
         Assert.Equal(staff.Concat(staff).Concat(staff).Concat(Enumerable.Repeat("G1.wav", 12)), played)
         Finish(form)
     End Sub
