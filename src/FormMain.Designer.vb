@@ -30,14 +30,14 @@ Partial Class FormMain
         Me.OpenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SaveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SaveAsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.PrintPreviewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PageSetupToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PrintToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SelectAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CopyToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AddScaleToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AddScaleToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AddTablatureStaffToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AddTablatureDividerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RemoveTablatureDividerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddWhiteSpaceToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Add1LineToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -105,7 +105,7 @@ Partial Class FormMain
         '
         'FileToolStripMenuItem
         '
-        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewToolStripMenuItem, Me.OpenToolStripMenuItem, Me.SaveToolStripMenuItem, Me.SaveAsToolStripMenuItem, Me.PrintPreviewToolStripMenuItem, Me.PrintToolStripMenuItem, Me.ExitToolStripMenuItem})
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewToolStripMenuItem, Me.OpenToolStripMenuItem, Me.SaveToolStripMenuItem, Me.SaveAsToolStripMenuItem, Me.PageSetupToolStripMenuItem, Me.PrintToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
         Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
         Me.FileToolStripMenuItem.Text = "File"
@@ -134,11 +134,11 @@ Partial Class FormMain
         Me.SaveAsToolStripMenuItem.Size = New System.Drawing.Size(133, 22)
         Me.SaveAsToolStripMenuItem.Text = "Save As"
         '
-        'PrintPreviewToolStripMenuItem
+        'PageSetupToolStripMenuItem
         '
-        Me.PrintPreviewToolStripMenuItem.Name = "PrintPreviewToolStripMenuItem"
-        Me.PrintPreviewToolStripMenuItem.Size = New System.Drawing.Size(133, 22)
-        Me.PrintPreviewToolStripMenuItem.Text = "Page Setup"
+        Me.PageSetupToolStripMenuItem.Name = "PageSetupToolStripMenuItem"
+        Me.PageSetupToolStripMenuItem.Size = New System.Drawing.Size(133, 22)
+        Me.PageSetupToolStripMenuItem.Text = "Page Setup"
         '
         'PrintToolStripMenuItem
         '
@@ -154,7 +154,7 @@ Partial Class FormMain
         '
         'EditToolStripMenuItem
         '
-        Me.EditToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelectAllToolStripMenuItem, Me.CopyToolStripMenuItem, Me.AddScaleToolStripMenuItem1, Me.AddScaleToolStripMenuItem, Me.RemoveTablatureDividerToolStripMenuItem, Me.AddWhiteSpaceToolStripMenuItem, Me.RemoveLineToolStripMenuItem})
+        Me.EditToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelectAllToolStripMenuItem, Me.CopyToolStripMenuItem, Me.AddTablatureStaffToolStripMenuItem, Me.AddTablatureDividerToolStripMenuItem, Me.RemoveTablatureDividerToolStripMenuItem, Me.AddWhiteSpaceToolStripMenuItem, Me.RemoveLineToolStripMenuItem})
         Me.EditToolStripMenuItem.Name = "EditToolStripMenuItem"
         Me.EditToolStripMenuItem.Size = New System.Drawing.Size(39, 20)
         Me.EditToolStripMenuItem.Text = "Edit"
@@ -171,17 +171,17 @@ Partial Class FormMain
         Me.CopyToolStripMenuItem.Size = New System.Drawing.Size(188, 22)
         Me.CopyToolStripMenuItem.Text = "Copy"
         '
-        'AddScaleToolStripMenuItem1
+        'AddTablatureStaffToolStripMenuItem
         '
-        Me.AddScaleToolStripMenuItem1.Name = "AddScaleToolStripMenuItem1"
-        Me.AddScaleToolStripMenuItem1.Size = New System.Drawing.Size(188, 22)
-        Me.AddScaleToolStripMenuItem1.Text = "Add Tablature Staff"
+        Me.AddTablatureStaffToolStripMenuItem.Name = "AddTablatureStaffToolStripMenuItem"
+        Me.AddTablatureStaffToolStripMenuItem.Size = New System.Drawing.Size(188, 22)
+        Me.AddTablatureStaffToolStripMenuItem.Text = "Add Tablature Staff"
         '
-        'AddScaleToolStripMenuItem
+        'AddTablatureDividerToolStripMenuItem
         '
-        Me.AddScaleToolStripMenuItem.Name = "AddScaleToolStripMenuItem"
-        Me.AddScaleToolStripMenuItem.Size = New System.Drawing.Size(188, 22)
-        Me.AddScaleToolStripMenuItem.Text = "Add Tablature Divider"
+        Me.AddTablatureDividerToolStripMenuItem.Name = "AddTablatureDividerToolStripMenuItem"
+        Me.AddTablatureDividerToolStripMenuItem.Size = New System.Drawing.Size(188, 22)
+        Me.AddTablatureDividerToolStripMenuItem.Text = "Add Tablature Divider"
         '
         'RemoveTablatureDividerToolStripMenuItem
         '
@@ -513,8 +513,8 @@ Partial Class FormMain
     Friend WithEvents SaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FourStringTextBox As System.Windows.Forms.TextBox
     Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AddScaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AddScaleToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddTablatureDividerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddTablatureStaffToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PipeTxtBox As System.Windows.Forms.TextBox
     Friend WithEvents SetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StringsLbl As System.Windows.Forms.Label
@@ -523,7 +523,7 @@ Partial Class FormMain
     Friend WithEvents PrintToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PageSetupDialog1 As System.Windows.Forms.PageSetupDialog
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
-    Friend WithEvents PrintPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PageSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

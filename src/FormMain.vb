@@ -79,7 +79,7 @@ err:
     ''' and break the 77-character line width. Text changes only by overtyping and through the menu
     ''' commands.
     ''' </summary>
-    Private Sub textBox1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TabTextBox.KeyDown
+    Private Sub TabTextBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TabTextBox.KeyDown
         On Error GoTo err
         ChkKey = False
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Back Or e.KeyCode = Keys.Tab Or e.KeyCode = Keys.Delete Then
@@ -95,7 +95,7 @@ err:
     ''' KeyPress runs before the typed character is inserted. Selecting the one character after the
     ''' caret makes the keystroke replace it rather than insert, so overtyping keeps the line width.
     ''' </summary>
-    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TabTextBox.KeyPress
+    Private Sub TabTextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TabTextBox.KeyPress
         On Error GoTo err
         If ChkKey = True Then
             e.Handled = True
@@ -178,7 +178,7 @@ err:
     ''' <summary>
     ''' Appends a blank staff template for the current string count at the end of the text.
     ''' </summary>
-    Private Sub AddScaleToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddScaleToolStripMenuItem1.Click
+    Private Sub AddTablatureStaffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTablatureStaffToolStripMenuItem.Click
         On Error GoTo err
         Dim left As Integer
         If T2 = 1 Then
@@ -326,7 +326,7 @@ err:
     ''' Turns the "-" at the caret's column into "|" on every string line of the staff. The first
     ''' pass only checks and the second writes, so a staff changes on all its strings or not at all.
     ''' </summary>
-    Private Sub AddMeasureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddScaleToolStripMenuItem.Click
+    Private Sub AddTablatureDividerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTablatureDividerToolStripMenuItem.Click
         On Error GoTo err
         Dim T As Single
         Dim left As Integer
@@ -463,10 +463,9 @@ err:
 
 
     ''' <summary>
-    ''' This handler belongs to the Page Setup menu item. Only OK copies the chosen settings into
-    ''' the print document.
+    ''' Only OK copies the chosen settings into the print document.
     ''' </summary>
-    Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
+    Private Sub PageSetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageSetupToolStripMenuItem.Click
         On Error GoTo err
         With PageSetupDialog1
             .Document = PrintDocument1

@@ -43,8 +43,8 @@ Public Class EditTests
         Dim item = {form.FourToolStripMenuItem, form.FiveToolStripMenuItem, form.SixToolStripMenuItem, form.SevenToolStripMenuItem, form.TwelveToolStripMenuItem}(Array.IndexOf({4, 5, 6, 7, 12}, strings))
         item.PerformClick()
         Dim text = form.TabTextBox.Text
-        form.AddScaleToolStripMenuItem1.PerformClick()
-        form.AddScaleToolStripMenuItem1.PerformClick()
+        form.AddTablatureStaffToolStripMenuItem.PerformClick()
+        form.AddTablatureStaffToolStripMenuItem.PerformClick()
         Dim template = form.TabTextBox.Text.Substring(text.Length)
         Assert.Equal(2 * (strings + 2) * 77, template.Length)
         Assert.Equal(text, form.TabTextBox.Text.Substring(0, text.Length))
@@ -62,7 +62,7 @@ Public Class EditTests
         Dim form = Start(Saved("6", Blank, Blank) & Staff)
         Dim top = 3 * 77
         form.TabTextBox.SelectionStart = top + 20
-        Assert.Empty(Answer(Sub() form.AddScaleToolStripMenuItem.PerformClick()))
+        Assert.Empty(Answer(Sub() form.AddTablatureDividerToolStripMenuItem.PerformClick()))
         For line = 0 To 5
             Assert.Equal("|", form.TabTextBox.Text.Substring(top + line * 77 + 20, 1))
         Next
@@ -80,10 +80,10 @@ Public Class EditTests
         Dim top = 3 * 77
         form.TabTextBox.SelectionStart = top - 77 + 20
         Dim text = form.TabTextBox.Text
-        Assert.Equal({form.msgf}, Answer(Sub() form.AddScaleToolStripMenuItem.PerformClick()))
+        Assert.Equal({form.msgf}, Answer(Sub() form.AddTablatureDividerToolStripMenuItem.PerformClick()))
         Assert.Equal(text, form.TabTextBox.Text)
         form.TabTextBox.SelectionStart = top + 20
-        form.AddScaleToolStripMenuItem.PerformClick()
+        form.AddTablatureDividerToolStripMenuItem.PerformClick()
         Press(form, top + 77 + 20, "type 5")
         text = form.TabTextBox.Text
         form.TabTextBox.SelectionStart = top + 20

@@ -28,7 +28,7 @@ Public Class FileTests
     Public Sub SaveWritesMarkerLineAndKeepsTheEditor()
         Dim form = Start(Saved("4", Blank, Blank))
         form.NewToolStripMenuItem.PerformClick()
-        form.AddScaleToolStripMenuItem1.PerformClick()
+        form.AddTablatureStaffToolStripMenuItem.PerformClick()
         Press(form, 6 * 77 + 5, "type 7")
         Dim text = form.TabTextBox.Text
         Dim path = IO.Path.Combine(Folder, "song.twf")
@@ -81,7 +81,7 @@ Public Class FileTests
         Dim path = OldFile()
         Assert.Equal({form.msga}, Answer(Sub() form.OpenToolStripMenuItem.PerformClick(), path))
         Assert.Equal(Blank & Staff, form.TabTextBox.Text)
-        Assert.Equal({form.msgc}, Answer(Sub() form.AddScaleToolStripMenuItem1.PerformClick()))
+        Assert.Equal({form.msgc}, Answer(Sub() form.AddTablatureStaffToolStripMenuItem.PerformClick()))
         Assert.Equal({form.msgb}, Answer(Sub() form.SaveToolStripMenuItem.PerformClick()))
         Assert.Equal(Blank & Staff, IO.File.ReadAllText(path))
         Dim marked = IO.Path.Combine(Folder, "marked.twf")

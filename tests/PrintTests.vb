@@ -56,9 +56,9 @@ Public Class PrintTests
     Public Sub PageSetupOkStoresAndCancelKeeps()
         Dim form = Start(Saved("6", Blank, Blank))
         Assert.False(form.PrintDocument1.DefaultPageSettings.Landscape)
-        Answer(Sub() form.PrintPreviewToolStripMenuItem.PerformClick(), "Landscape>Cancel")
+        Answer(Sub() form.PageSetupToolStripMenuItem.PerformClick(), "Landscape>Cancel")
         Assert.False(form.PrintDocument1.DefaultPageSettings.Landscape)
-        Answer(Sub() form.PrintPreviewToolStripMenuItem.PerformClick(), "Landscape>OK")
+        Answer(Sub() form.PageSetupToolStripMenuItem.PerformClick(), "Landscape>OK")
         Assert.True(form.PrintDocument1.DefaultPageSettings.Landscape)
         Finish(form)
     End Sub
