@@ -750,7 +750,7 @@ err:
     ''' </summary>
     Private Sub SaveFile()
         On Error GoTo err
-        Dim FileRead As System.IO.StreamWriter
+        Dim FileWrite As System.IO.StreamWriter
         Dim FileName As String = ""
         Dim Marked As Boolean = False
         ' An empty FileTitle means the text has never been saved, so the dialog supplies the path.
@@ -781,10 +781,10 @@ err:
                 TabTextBox.Paste()
 
                 ' False overwrites an existing file instead of appending to it.
-                FileRead = New System.IO.StreamWriter(FileName, False)
-                FileRead.Write(TabTextBox.Text)
+                FileWrite = New System.IO.StreamWriter(FileName, False)
+                FileWrite.Write(TabTextBox.Text)
 
-                FileRead.Close()
+                FileWrite.Close()
 
                 TabTextBox.SelectionStart = 77
                 TabTextBox.SelectionLength = 77
@@ -811,10 +811,10 @@ err:
             TabTextBox.SelectionLength = 1
             TabTextBox.Paste()
 
-            FileRead = New System.IO.StreamWriter(FileName, False)
-            FileRead.Write(TabTextBox.Text)
+            FileWrite = New System.IO.StreamWriter(FileName, False)
+            FileWrite.Write(TabTextBox.Text)
 
-            FileRead.Close()
+            FileWrite.Close()
 
             TabTextBox.SelectionStart = 77
             TabTextBox.SelectionLength = 77
@@ -840,7 +840,7 @@ err:
 
     Private Sub SaveFileAs()
         On Error GoTo err
-        Dim FileRead As System.IO.StreamWriter
+        Dim FileWrite As System.IO.StreamWriter
         Dim FileName As String = ""
         Dim Marked As Boolean = False
         SaveFileDialog1.Filter = "Tablature File (*.twf)|*.twf|Text File (*.txt)|*.txt"
@@ -864,9 +864,9 @@ err:
             StringNumTextBox.Copy()
             TabTextBox.SelectionLength = 1
             TabTextBox.Paste()
-            FileRead = New System.IO.StreamWriter(FileName, False)
-            FileRead.Write(TabTextBox.Text)
-            FileRead.Close()
+            FileWrite = New System.IO.StreamWriter(FileName, False)
+            FileWrite.Write(TabTextBox.Text)
+            FileWrite.Close()
             TabTextBox.SelectionStart = 77
             TabTextBox.SelectionLength = 77
             TabTextBox.Cut()
@@ -983,10 +983,10 @@ err:
         End If
         DashTxtBox.SelectAll()
         DashTxtBox.Copy()
-        Dim spacee As Single = 1
+        Dim StringLine As Single = 1
         I = StringsLbl.Text
         TopCursorLocation = TabTextBox.SelectionStart
-        For spacee = 1 To I Step 1
+        For StringLine = 1 To I Step 1
             left = TabTextBox.SelectionStart
             TabTextBox.SelectionLength = 1
             If TabTextBox.SelectedText <> "|" Then
@@ -998,7 +998,7 @@ err:
         Next
         TabTextBox.SelectionStart = TopCursorLocation
         If CanPaste = 1 Then
-            For spacee = 1 To I Step 1
+            For StringLine = 1 To I Step 1
                 left = TabTextBox.SelectionStart
                 TabTextBox.SelectionLength = 1
                 TabTextBox.Paste()
@@ -1589,7 +1589,7 @@ err:
     ''' </summary>
     Private Sub FindMusic()
         On Error GoTo err
-        Dim Player As String = " "
+        Dim FirstChar As String = " "
 
         PositionStart = CursorLocation
         PositionEnd = ""
@@ -1599,14 +1599,14 @@ err:
 
             TabTextBox.SelectionStart = PositionStart
             TabTextBox.SelectionLength = 1
-            Player = TabTextBox.SelectedText
+            FirstChar = TabTextBox.SelectedText
             TabTextBox.DeselectAll()
             TabTextBox.SelectionStart = PositionStart
 
-            If Player = "G" Or Player = "e" Or Player = "E" Then
+            If FirstChar = "G" Or FirstChar = "e" Or FirstChar = "E" Then
                 Exit Do
             Else
-                If Player = "" Then
+                If FirstChar = "" Then
                     PositionEnd = "1"
                     Exit Do
                 End If
@@ -1711,7 +1711,7 @@ err:
     ''' A digit sets Repeats and sets Num to 1. "R", "X" and "T" are kept with Num at 0 so the
     ''' caller reads the characters after them. Anything else empties RepeatTest.
     ''' </summary>
-    Private Sub CheckA()
+    Private Sub CheckRepeatTest()
         On Error GoTo err
         Num = 0
         If RepeatTest = "0" Then
@@ -1783,7 +1783,7 @@ err:
     ''' Anything other than a digit, "-" or "|" becomes "-", so letters and spaces count as an empty
     ''' position.
     ''' </summary>
-    Private Sub CheckB()
+    Private Sub CheckSelectedItem()
         On Error GoTo err
         If SelectedItem = "-" Then
             Exit Sub
@@ -1865,19 +1865,15 @@ err:
     ''' </summary>
     Private Sub Play()
         On Error GoTo err
-        Dim fret As Single = 0
-        Dim Maxfret As Single = 100
+        Dim Column As Single = 0
+        Dim Fret As Single = 100
         Dim I As Single
         Dim Z As Single
-        Dim S As Single
         Dim T1 As Single
 
-        I = PositionStart
         Z = PositionStart
-        S = PositionStart
 
         'Find The Repeats
-        fret = 0
         StringNumber = 1
         RepeatCheck()
         NumberOfRepeats = Repeats
@@ -1886,17 +1882,16 @@ err:
         For Me.Repeatstart = 0 To Me.NumberOfRepeats Step 1
             ' Every repeat pass restarts at the first playing column.
             PositionStart = Z
-            fret = 0
+            Column = 0
             I = Z
-            S = Z
             Do Until I >= MovingZ
-                PositionStart = S + fret
+                PositionStart = Z + Column
                 StringNumber = 1
                 TabTextBox.SelectionStart = PositionStart
                 TabTextBox.SelectionLength = 1
                 SelectedItem = TabTextBox.SelectedText
                 TabTextBox.DeselectAll()
-                CheckB()
+                CheckSelectedItem()
 
                 ' Stops at the last string line, so an empty column never reads past the staff.
                 Do Until SelectedItem <> "-" Or StringNumber >= numofstrings
@@ -1905,42 +1900,42 @@ err:
                     TabTextBox.SelectionLength = 1
                     SelectedItem = TabTextBox.SelectedText
                     TabTextBox.DeselectAll()
-                    CheckB()
+                    CheckSelectedItem()
                     StringNumber = StringNumber + 1
                 Loop
                 If SelectedItem <> "-" And SelectedItem <> "|" Then
-                    Maxfret = SelectedItem
+                    Fret = SelectedItem
                     TabTextBox.SelectionStart = PositionStart + 1
                     TabTextBox.SelectionLength = 1
                     SelectedItem = TabTextBox.SelectedText
-                    CheckB()
+                    CheckSelectedItem()
                     ' Two adjacent digits form a two-digit fret. The extra increments skip the
                     ' second digit's column so it is not played again.
                     If SelectedItem <> "-" And SelectedItem <> "|" Then
                         TabTextBox.SelectionStart = PositionStart
                         TabTextBox.SelectionLength = 2
                         SelectedItem = TabTextBox.SelectedText
-                        Maxfret = SelectedItem
-                        fret = fret + 1
+                        Fret = SelectedItem
+                        Column = Column + 1
                         I = I + 1
                     End If
                 End If
 
-                fret = fret + 1
+                Column = Column + 1
                 I = I + 1
 
 
-                ' Frets above 30 play nothing. This includes the 100 left in Maxfret when the
+                ' Frets above 30 play nothing. This includes the 100 left in Fret when the
                 ' column held no digit.
-                If Maxfret > 30 Then
+                If Fret > 30 Then
                 Else
-                    fretnumber = CStr(Maxfret)
+                    fretnumber = CStr(Fret)
                     GetOpenNote()
                     PlayNote()
                 End If
 
 
-                Maxfret = 100
+                Fret = 100
 
             Loop
 
@@ -1975,7 +1970,7 @@ err:
         RepeatTest = TabTextBox.SelectedText
         TabTextBox.DeselectAll()
 
-        CheckA()
+        CheckRepeatTest()
 
         If RepeatTest <> "" Then
             If RepeatTest = "R" Or RepeatTest = "X" Or RepeatTest = "T" Then
@@ -1984,7 +1979,7 @@ err:
                 RepeatTest = TabTextBox.SelectedText
                 TabTextBox.DeselectAll()
 
-                CheckA()
+                CheckRepeatTest()
 
                 If RepeatTest <> "" Then
                     TabTextBox.SelectionStart = PositionStart + 2
@@ -1992,7 +1987,7 @@ err:
                     RepeatTest = TabTextBox.SelectedText
                     TabTextBox.DeselectAll()
 
-                    CheckA()
+                    CheckRepeatTest()
                     If RepeatTest <> "" And Num = 1 Then
 
                         TabTextBox.SelectionStart = PositionStart + 1
@@ -2006,7 +2001,7 @@ err:
                 TabTextBox.SelectionLength = 1
                 RepeatTest = TabTextBox.SelectedText
 
-                CheckA()
+                CheckRepeatTest()
                 If RepeatTest <> "" And Num = 1 Then
 
                     TabTextBox.DeselectAll()
