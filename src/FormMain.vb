@@ -36,11 +36,11 @@ Public Class FormMain
     ''' </summary>
     Dim T1 As Integer
     ''' <summary>
-    ''' T2 is 1 while the loaded text has no recognised string-count marker. Adding a staff or
-    ''' divider, removing a divider and saving a pending upgrade are all refused until a Number of
-    ''' Strings item sets it back to 0.
+    ''' NoStringCount is 1 while the loaded text has no recognised string-count marker. Adding a
+    ''' staff or divider, removing a divider and saving a pending upgrade are all refused until a
+    ''' Number of Strings item sets it back to 0.
     ''' </summary>
-    Dim T2 As Integer
+    Dim NoStringCount As Integer
     Dim T3 As Integer
     Public CursorLocation As Integer
     Public EndZ As Single = 0
@@ -133,7 +133,7 @@ err:
         If Upgrade = 0 Then
             SaveFile()
         Else
-            If T2 = 0 Then
+            If NoStringCount = 0 Then
                 SaveFile()
             Else
                 MsgBox(msgb, MsgBoxStyle.Information)
@@ -181,7 +181,7 @@ err:
     Private Sub AddTablatureStaffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTablatureStaffToolStripMenuItem.Click
         On Error GoTo err
         Dim left As Integer
-        If T2 = 1 Then
+        If NoStringCount = 1 Then
             MsgBox(msgc, MsgBoxStyle.Information)
             TabTextBox.DeselectAll()
             Exit Sub
@@ -333,7 +333,7 @@ err:
         Dim TopCursorLocation As Integer
         Dim I As Integer
         Dim CanPaste As Single = 1
-        If T2 = 1 Then
+        If NoStringCount = 1 Then
             MsgBox(msgd, MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -674,9 +674,9 @@ err:
             End If
 
             ' No marker means a file in an earlier format. Nothing is cut, no string count is
-            ' checked, and T2 blocks editing until the user picks a count.
+            ' checked, and NoStringCount blocks editing until the user picks a count.
             If T1 = 0 Then
-                T2 = 1
+                NoStringCount = 1
                 FourToolStripMenuItem.Checked = False
                 FiveToolStripMenuItem.Checked = False
                 SixToolStripMenuItem.Checked = False
@@ -688,7 +688,7 @@ err:
                 TabTextBox.SelectionStart = 77
                 ChangeLbl.Text = "0"
             Else
-                T2 = 0
+                NoStringCount = 0
                 TabTextBox.DeselectAll()
                 ' Cutting the 77-character marker line gives back the text exactly as it was shown
                 ' when the file was saved.
@@ -943,7 +943,7 @@ err:
             TabTextBox.Paste()
         Next
         ChangeLbl.Text = "0"
-        T2 = 0
+        NoStringCount = 0
         Upgrade = 0
         FileTitle = ""
         FileNameLbl.Text = ""
@@ -977,7 +977,7 @@ err:
         Dim left As Integer
         Dim I As Integer
         Dim CanPaste As Integer = 1
-        If T2 = 1 Then
+        If NoStringCount = 1 Then
             MsgBox(msgg, MsgBoxStyle.Information)
             Exit Sub
         End If
@@ -1013,15 +1013,15 @@ err:
     End Sub
 
     ''' <summary>
-    ''' Choosing a count clears T2, which unblocks the staff and divider commands and a pending
-    ''' upgrade save. It also marks the text as changed so the new marker gets saved. CheckOnClick
-    ''' checks this item; the code unchecks the others.
+    ''' Choosing a count clears NoStringCount, which unblocks the staff and divider commands and a
+    ''' pending upgrade save. It also marks the text as changed so the new marker gets saved.
+    ''' CheckOnClick checks this item; the code unchecks the others.
     ''' </summary>
     Private Sub FourToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourToolStripMenuItem.Click
         On Error GoTo err
         StringsLbl.Text = CStr(4)
         StringNumTextBox.Text = StringsLbl.Text
-        T2 = 0
+        NoStringCount = 0
         ChangeLbl.Text = "1"
         FiveToolStripMenuItem.Checked = False
         SixToolStripMenuItem.Checked = False
@@ -1036,7 +1036,7 @@ err:
         On Error GoTo err
         StringsLbl.Text = CStr(5)
         StringNumTextBox.Text = StringsLbl.Text
-        T2 = 0
+        NoStringCount = 0
         ChangeLbl.Text = "1"
         FourToolStripMenuItem.Checked = False
         SixToolStripMenuItem.Checked = False
@@ -1051,7 +1051,7 @@ err:
         On Error GoTo err
         StringsLbl.Text = CStr(6)
         StringNumTextBox.Text = StringsLbl.Text
-        T2 = 0
+        NoStringCount = 0
         ChangeLbl.Text = "1"
         FourToolStripMenuItem.Checked = False
         FiveToolStripMenuItem.Checked = False
@@ -1066,7 +1066,7 @@ err:
         On Error GoTo err
         StringsLbl.Text = CStr(7)
         StringNumTextBox.Text = StringsLbl.Text
-        T2 = 0
+        NoStringCount = 0
         ChangeLbl.Text = "1"
         FourToolStripMenuItem.Checked = False
         FiveToolStripMenuItem.Checked = False
@@ -1081,7 +1081,7 @@ err:
         On Error GoTo err
         StringsLbl.Text = CStr(12)
         StringNumTextBox.Text = "X"
-        T2 = 0
+        NoStringCount = 0
         ChangeLbl.Text = "1"
         FourToolStripMenuItem.Checked = False
         FiveToolStripMenuItem.Checked = False
@@ -1194,7 +1194,7 @@ err:
 
         ' Same marker handling as at startup.
         If T1 = 0 Then
-            T2 = 1
+            NoStringCount = 1
             FourToolStripMenuItem.Checked = False
             FiveToolStripMenuItem.Checked = False
             SixToolStripMenuItem.Checked = False
@@ -1206,7 +1206,7 @@ err:
             TabTextBox.SelectionStart = 77
             ChangeLbl.Text = "0"
         Else
-            T2 = 0
+            NoStringCount = 0
             Upgrade = 0
             TabTextBox.DeselectAll()
             TabTextBox.SelectionStart = 77
@@ -1250,7 +1250,7 @@ err:
         If Upgrade = 0 Then
             SaveFileAs()
         Else
-            If T2 = 0 Then
+            If NoStringCount = 0 Then
                 SaveFileAs()
             Else
                 MsgBox(msgb, MsgBoxStyle.Information)
@@ -1510,7 +1510,7 @@ err:
             Exit Sub
         End If
         Upgrade = 1
-        T2 = 1
+        NoStringCount = 1
         FourToolStripMenuItem.Checked = False
         FiveToolStripMenuItem.Checked = False
         SixToolStripMenuItem.Checked = False
