@@ -48,7 +48,7 @@ Public Class FormMain
     Public NumberOfRepeats As Single = 0
     Public PositionHolder As Integer
     Public StringNumber As Single = 1
-    Public Repeats As Single = "0"
+    Public Repeats As Single = 0
     Public RepeatTest As String = ""
     Public Repeatstart As Single
     Public MovingZ As Single
@@ -110,7 +110,6 @@ err:
         TabTextBox.DeselectAll()
         TabTextBox.SelectionStart = left
 
-        Loc = 0
         ' If the character after the caret is the CR of the line end, the caret moves 2 past CR LF
         ' to the first column of the next line. Typing at the end of a line then carries on below
         ' instead of overwriting the line break.
@@ -157,7 +156,6 @@ err:
         ' "C:\Tabs\song", then "Tabs\song", then "song".
         Length = Len(FileTitle) - 4
         FileTitle = Microsoft.VisualBasic.Left(FileTitle, Length)
-        T1 = 0
         T1 = InStr(FileTitle, "\")
         If T1 <> 0 Then
             Do
@@ -165,7 +163,6 @@ err:
                 ' T1, dropping the backslash itself.
                 Length = Len(FileTitle) - T1
                 FileTitle = Microsoft.VisualBasic.Right(FileTitle, Length)
-                T1 = 0
                 T1 = InStr(FileTitle, "\")
             Loop Until T1 = 0
         End If
@@ -423,8 +420,6 @@ err:
             rhPrint = rwPrint
             rwPrint = tmp
         End If
-        Dim LineNumber As Integer
-        LineNumber = CInt(rhPrint / fnt.Height)
         'create a rectangle that the text fits in
         Dim rctPrint As New RectangleF(lmPrint, tmPrint, _
           rwPrint, rhPrint)
@@ -601,13 +596,11 @@ err:
             FileTitle = saveFileName
             Length = Len(FileTitle) - 4
             FileTitle = Microsoft.VisualBasic.Left(FileTitle, Length)
-            T1 = 0
             T1 = InStr(FileTitle, "\")
             If T1 <> 0 Then
                 Do
                     Length = Len(FileTitle) - T1
                     FileTitle = Microsoft.VisualBasic.Right(FileTitle, Length)
-                    T1 = 0
                     T1 = InStr(FileTitle, "\")
                 Loop Until T1 = 0
             End If
@@ -616,11 +609,10 @@ err:
             TabTextBox.SelectionStart = 77
             TabTextBox.SelectionLength = 1
             T1 = 0
-            T = ""
             T = TabTextBox.SelectedText
             If T = "4" Then
                 T1 = 1
-                StringsLbl.Text = CStr(4)
+                StringsLbl.Text = "4"
                 StringNumTextBox.Text = StringsLbl.Text
                 FourToolStripMenuItem.Checked = True
                 FiveToolStripMenuItem.Checked = False
@@ -630,7 +622,7 @@ err:
             Else
                 If T = "5" Then
                     T1 = 1
-                    StringsLbl.Text = CStr(5)
+                    StringsLbl.Text = "5"
                     StringNumTextBox.Text = StringsLbl.Text
                     FourToolStripMenuItem.Checked = False
                     FiveToolStripMenuItem.Checked = True
@@ -640,7 +632,7 @@ err:
                 Else
                     If T = "6" Then
                         T1 = 1
-                        StringsLbl.Text = CStr(6)
+                        StringsLbl.Text = "6"
                         StringNumTextBox.Text = StringsLbl.Text
                         FourToolStripMenuItem.Checked = False
                         FiveToolStripMenuItem.Checked = False
@@ -650,7 +642,7 @@ err:
                     Else
                         If T = "7" Then
                             T1 = 1
-                            StringsLbl.Text = CStr(7)
+                            StringsLbl.Text = "7"
                             StringNumTextBox.Text = StringsLbl.Text
                             FourToolStripMenuItem.Checked = False
                             FiveToolStripMenuItem.Checked = False
@@ -660,7 +652,7 @@ err:
                         Else
                             If T = "X" Then
                                 T1 = 1
-                                StringsLbl.Text = CStr(12)
+                                StringsLbl.Text = "12"
                                 StringNumTextBox.Text = "X"
                                 FourToolStripMenuItem.Checked = False
                                 FiveToolStripMenuItem.Checked = False
@@ -1019,7 +1011,7 @@ err:
     ''' </summary>
     Private Sub FourToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourToolStripMenuItem.Click
         On Error GoTo err
-        StringsLbl.Text = CStr(4)
+        StringsLbl.Text = "4"
         StringNumTextBox.Text = StringsLbl.Text
         NoStringCount = 0
         ChangeLbl.Text = "1"
@@ -1034,7 +1026,7 @@ err:
 
     Private Sub FiveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FiveToolStripMenuItem.Click
         On Error GoTo err
-        StringsLbl.Text = CStr(5)
+        StringsLbl.Text = "5"
         StringNumTextBox.Text = StringsLbl.Text
         NoStringCount = 0
         ChangeLbl.Text = "1"
@@ -1049,7 +1041,7 @@ err:
 
     Private Sub SixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixToolStripMenuItem.Click
         On Error GoTo err
-        StringsLbl.Text = CStr(6)
+        StringsLbl.Text = "6"
         StringNumTextBox.Text = StringsLbl.Text
         NoStringCount = 0
         ChangeLbl.Text = "1"
@@ -1064,7 +1056,7 @@ err:
 
     Private Sub SevenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SevenToolStripMenuItem.Click
         On Error GoTo err
-        StringsLbl.Text = CStr(7)
+        StringsLbl.Text = "7"
         StringNumTextBox.Text = StringsLbl.Text
         NoStringCount = 0
         ChangeLbl.Text = "1"
@@ -1079,7 +1071,7 @@ err:
 
     Private Sub TwelveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwelveToolStripMenuItem.Click
         On Error GoTo err
-        StringsLbl.Text = CStr(12)
+        StringsLbl.Text = "12"
         StringNumTextBox.Text = "X"
         NoStringCount = 0
         ChangeLbl.Text = "1"
@@ -1135,11 +1127,10 @@ err:
         TabTextBox.SelectionStart = 77
         T1 = 0
         TabTextBox.SelectionLength = 1
-        TF = ""
         TF = TabTextBox.SelectedText
         If TF = "4" Then
             T1 = 1
-            StringsLbl.Text = CStr(4)
+            StringsLbl.Text = "4"
             StringNumTextBox.Text = StringsLbl.Text
             FourToolStripMenuItem.Checked = True
             FiveToolStripMenuItem.Checked = False
@@ -1149,7 +1140,7 @@ err:
         Else
             If TF = "5" Then
                 T1 = 1
-                StringsLbl.Text = CStr(5)
+                StringsLbl.Text = "5"
                 StringNumTextBox.Text = StringsLbl.Text
                 FourToolStripMenuItem.Checked = False
                 FiveToolStripMenuItem.Checked = True
@@ -1159,7 +1150,7 @@ err:
             Else
                 If TF = "6" Then
                     T1 = 1
-                    StringsLbl.Text = CStr(6)
+                    StringsLbl.Text = "6"
                     StringNumTextBox.Text = StringsLbl.Text
                     FourToolStripMenuItem.Checked = False
                     FiveToolStripMenuItem.Checked = False
@@ -1169,7 +1160,7 @@ err:
                 Else
                     If TF = "7" Then
                         T1 = 1
-                        StringsLbl.Text = CStr(7)
+                        StringsLbl.Text = "7"
                         StringNumTextBox.Text = StringsLbl.Text
                         FourToolStripMenuItem.Checked = False
                         FiveToolStripMenuItem.Checked = False
@@ -1179,7 +1170,7 @@ err:
                     Else
                         If TF = "X" Then
                             T1 = 1
-                            StringsLbl.Text = CStr(12)
+                            StringsLbl.Text = "12"
                             StringNumTextBox.Text = "X"
                             FourToolStripMenuItem.Checked = False
                             FiveToolStripMenuItem.Checked = False
@@ -1223,13 +1214,11 @@ err:
             FileTitle = saveFileName
             Length = Len(FileTitle) - 4
             FileTitle = Microsoft.VisualBasic.Left(FileTitle, Length)
-            T1 = 0
             T1 = InStr(FileTitle, "\")
             If T1 <> 0 Then
                 Do
                     Length = Len(FileTitle) - T1
                     FileTitle = Microsoft.VisualBasic.Right(FileTitle, Length)
-                    T1 = 0
                     T1 = InStr(FileTitle, "\")
                 Loop Until T1 = 0
             End If
@@ -1284,7 +1273,6 @@ err:
                 Do
                     Length = Len(FileTitle) - tt1
                     FileTitle = Microsoft.VisualBasic.Right(FileTitle, Length)
-                    tt1 = 0
                     tt1 = InStr(FileTitle, "\")
                 Loop Until tt1 = 0
             End If
@@ -1461,7 +1449,6 @@ err:
         TabTextBox.SelectionLength = 75
         T = TabTextBox.SelectedText
         TabTextBox.DeselectAll()
-        T1 = 0
         T1 = InStr(T, vbCr)
         If T1 <> 0 Then
             Length = 76 - T1
@@ -1527,13 +1514,11 @@ err:
             FileTitle = saveFileName
             Length = Len(FileTitle) - 4
             FileTitle = Microsoft.VisualBasic.Left(FileTitle, Length)
-            T1 = 0
             T1 = InStr(FileTitle, "\")
             If T1 <> 0 Then
                 Do
                     Length = Len(FileTitle) - T1
                     FileTitle = Microsoft.VisualBasic.Right(FileTitle, Length)
-                    T1 = 0
                     T1 = InStr(FileTitle, "\")
                 Loop Until T1 = 0
             End If
@@ -1550,7 +1535,7 @@ err:
         EndLocation = ""
         CursorLocation = 0
         SelectedItem = "0"
-        numofstrings = CStr(StringsLbl.Text)
+        numofstrings = StringsLbl.Text
 
         FindMusic()
         ' PositionStart + 74 is the last of the 75 columns on that line.
@@ -1832,7 +1817,7 @@ err:
         EndLocation = ""
         CursorLocation = 0
         SelectedItem = "0"
-        numofstrings = CStr(StringsLbl.Text)
+        numofstrings = StringsLbl.Text
 
         FindMusic()
         EndZ = PositionStart + 74
@@ -1962,7 +1947,6 @@ err:
     Private Sub RepeatCheck()
         On Error GoTo err
         Repeats = 0
-        RepeatTest = ""
 
         PositionStart = PositionStart - 77
         TabTextBox.SelectionStart = PositionStart
@@ -1992,7 +1976,7 @@ err:
 
                         TabTextBox.SelectionStart = PositionStart + 1
                         TabTextBox.SelectionLength = 2
-                        Repeats = CStr(TabTextBox.SelectedText)
+                        Repeats = TabTextBox.SelectedText
                         TabTextBox.DeselectAll()
                     End If
                 End If
@@ -2008,7 +1992,7 @@ err:
 
                     TabTextBox.SelectionStart = PositionStart
                     TabTextBox.SelectionLength = 2
-                    Repeats = CStr(TabTextBox.SelectedText)
+                    Repeats = TabTextBox.SelectedText
 
                     TabTextBox.DeselectAll()
 
