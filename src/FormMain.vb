@@ -28,7 +28,6 @@ Public Class FormMain
     ''' keystroke.
     ''' </summary>
     Dim ChkKey As Boolean = False
-    Dim FN As String
     Public fretnumber As String
     ''' <summary>
     ''' T1 is shared scratch: a "marker found" flag while a file loads, and a backslash position
@@ -43,7 +42,6 @@ Public Class FormMain
     Dim NoStringCount As Integer
     Dim T3 As Integer
     Public CursorLocation As Integer
-    Public EndZ As Single = 0
     Public EndLocation As String
     Public NumberOfRepeats As Single = 0
     Public PositionHolder As Integer
@@ -51,7 +49,7 @@ Public Class FormMain
     Public Repeats As Single = 0
     Public RepeatTest As String = ""
     Public Repeatstart As Single
-    Public MovingZ As Single
+    Public LineEnd As Single
     Public Num As Single = 0
     Public SelectedItem As String = "0"
 
@@ -587,11 +585,10 @@ err:
             ChangeLbl.Text = "0"
         Else
             strCommandLine = CS.Replace("""", "")
-            FN = strCommandLine
             FileRead = New System.IO.StreamReader(strCommandLine)
             TabTextBox.Text += FileRead.ReadToEnd
             FileRead.Close()
-            FileNameLbl.Text = FN
+            FileNameLbl.Text = strCommandLine
             saveFileName = FileNameLbl.Text
             FileTitle = saveFileName
             Length = Len(FileTitle) - 4
@@ -1539,8 +1536,7 @@ err:
 
         FindMusic()
         ' PositionStart + 74 is the last of the 75 columns on that line.
-        EndZ = PositionStart + 74
-        MovingZ = EndZ
+        LineEnd = PositionStart + 74
         PositionHolder = PositionStart
         ' Playing starts three columns into the line, and PositionHolder keeps the line start.
         PositionStart = PositionStart + 3
@@ -1550,8 +1546,7 @@ err:
 
             If EndLocation = "End" Then
                 FindMusic()
-                EndZ = PositionStart + 74
-                MovingZ = EndZ
+                LineEnd = PositionStart + 74
                 PositionHolder = PositionStart
                 PositionStart = PositionStart + 3
             Else
@@ -1820,8 +1815,7 @@ err:
         numofstrings = StringsLbl.Text
 
         FindMusic()
-        EndZ = PositionStart + 74
-        MovingZ = EndZ
+        LineEnd = PositionStart + 74
         PositionHolder = PositionStart
         PositionStart = PositionStart + 3
         Do Until PositionEnd = "1"
@@ -1830,8 +1824,7 @@ err:
                 EndLocation = "End"
             Else
                 FindMusic()
-                EndZ = PositionStart + 74
-                MovingZ = EndZ
+                LineEnd = PositionStart + 74
                 PositionHolder = PositionStart
                 PositionStart = PositionStart + 3
             End If
@@ -1853,10 +1846,10 @@ err:
         Dim Column As Single = 0
         Dim Fret As Single = 100
         Dim I As Single
-        Dim Z As Single
+        Dim FirstColumn As Single
         Dim T1 As Single
 
-        Z = PositionStart
+        FirstColumn = PositionStart
 
         'Find The Repeats
         StringNumber = 1
@@ -1866,11 +1859,11 @@ err:
 
         For Me.Repeatstart = 0 To Me.NumberOfRepeats Step 1
             ' Every repeat pass restarts at the first playing column.
-            PositionStart = Z
+            PositionStart = FirstColumn
             Column = 0
-            I = Z
-            Do Until I >= MovingZ
-                PositionStart = Z + Column
+            I = FirstColumn
+            Do Until I >= LineEnd
+                PositionStart = FirstColumn + Column
                 StringNumber = 1
                 TabTextBox.SelectionStart = PositionStart
                 TabTextBox.SelectionLength = 1
