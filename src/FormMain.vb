@@ -21,7 +21,6 @@ Public Class FormMain
     Public PositionStart As Integer
     Public PositionEnd As String
     Public numofstrings As Single
-    Public stringnum As Single
     Public stringopennote As String
     ''' <summary>
     ''' Set in KeyDown and read in KeyPress, which Windows Forms raises afterwards for the same
@@ -40,7 +39,6 @@ Public Class FormMain
     ''' Number of Strings item sets it back to 0.
     ''' </summary>
     Dim NoStringCount As Integer
-    Dim T3 As Integer
     Public CursorLocation As Integer
     Public EndLocation As String
     Public NumberOfRepeats As Single = 0
