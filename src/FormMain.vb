@@ -884,7 +884,7 @@ err:
 
     Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItem.Click
         On Error GoTo err
-        TabTextBox.DeselectAll()
+        TabTextBox.Select(0, 0)
         TabTextBox.SelectAll()
         Exit Sub
 err:

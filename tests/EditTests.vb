@@ -29,6 +29,10 @@ Public Class EditTests
         Assert.Equal(form.TabTextBox.Text, form.TabTextBox.SelectedText)
         form.CopyToolStripMenuItem.PerformClick()
         Assert.Equal(form.TabTextBox.Text, Clipboard.GetText())
+        form.AddTablatureStaffToolStripMenuItem.PerformClick()
+        form.SelectAllToolStripMenuItem.PerformClick()
+        form.CopyToolStripMenuItem.PerformClick()
+        Assert.Equal(form.TabTextBox.Text, Clipboard.GetText())
         Finish(form)
     End Sub
 
